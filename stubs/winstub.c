@@ -22,18 +22,36 @@ short QueryPerformanceCounter(int64_t *count)
     return 1;
 }
 
-/* Hands the message to the window's WndProc through Mono's own Windows Forms. On the window's
- * thread that call returns only when the message has been handled. */
+static MonoMethod *find(const char *name)
+{
+    MonoMethodDesc *desc = mono_method_desc_new(name, 1);
+    MonoMethod *method = mono_method_desc_search_in_image(desc, mono_image_loaded("System.Windows.Forms"));
+    mono_method_desc_free(desc);
+    return method;
+}
+
+/* Hands the message to the window through Mono's own Windows Forms, on the calling thread; on
+ * the window's thread the call returns only when the message has been handled. */
 void *SendMessage(void *hWnd, unsigned int msg, void *wParam, void *lParam)
 {
-    static MonoMethod *send;
-    if (!send) {
-        MonoMethodDesc *desc = mono_method_desc_new(
-            "System.Windows.Forms.XplatUI:SendMessage(intptr,System.Windows.Forms.Msg,intptr,intptr)", 1);
-        send = mono_method_desc_search_in_image(desc, mono_image_loaded("System.Windows.Forms"));
-        mono_method_desc_free(desc);
-    }
+    static MonoMethod *send, *from_handle, *create, *def_wnd_proc, *result;
     int message = (int)msg;
     void *args[] = { &hWnd, &message, &wParam, &lParam };
-    return *(void **)mono_object_unbox(mono_runtime_invoke(send, NULL, args, NULL));
+    if (msg < 0x400) {
+        send = send ? send : find("System.Windows.Forms.XplatUI:SendMessage(intptr,System.Windows.Forms.Msg,intptr,intptr)");
+        return *(void **)mono_object_unbox(mono_runtime_invoke(send, NULL, args, NULL));
+    }
+    /* WM_USER and above: Windows Forms on Windows leaves these to the control's DefWndProc, but
+     * Mono's WndProc keeps some for itself (0x401 is its mouse-enter), so they go there directly. */
+    if (!def_wnd_proc) {
+        from_handle = find("System.Windows.Forms.Control:FromHandle(intptr)");
+        create = find("System.Windows.Forms.Message:Create(intptr,int,intptr,intptr)");
+        def_wnd_proc = find("System.Windows.Forms.Control:DefWndProc(System.Windows.Forms.Message&)");
+        result = find("System.Windows.Forms.Message:get_Result()");
+    }
+    void *handle[] = { &hWnd };
+    MonoObject *control = mono_runtime_invoke(from_handle, NULL, handle, NULL);
+    void *m[] = { mono_object_unbox(mono_runtime_invoke(create, NULL, args, NULL)) };
+    mono_runtime_invoke(mono_object_get_virtual_method(control, def_wnd_proc), control, m, NULL);
+    return *(void **)mono_object_unbox(mono_runtime_invoke(result, m[0], NULL, NULL));
 }

@@ -1,4 +1,6 @@
 Public Class FormJobs
+    Private Const Wrong_Size = "Wrong size by user's setting"
+
     <Fact>
     Public Sub StartReportsFourPortsAndShowsDemoGeometry()
         FormRun.Run(
@@ -9,6 +11,107 @@ Public Class FormJobs
                              {run.Text("textBox_XO"), run.Text("textBox_XA"), run.Text("textBox_XS"), run.Text("textBox_YO"), run.Text("textBox_YA"), run.Text("textBox_YS")})
                 Assert.Equal("NTSC", run.Text("comboBox_format"))
                 Assert.True(run.Find(Of RadioButton)("radioButton_callback").Checked)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SetConfigWritesDefaultsIntoEmptiedBoxes()
+        FormRun.Run(
+            Sub(run)
+                For Each name In {"textBox_XS", "textBox_YA", "textBox_XO"}
+                    run.Find(Of TextBox)(name).Text = ""
+                Next
+                run.Click("button_set")
+                Assert.Equal({"1", "10", "0"}, {run.Text("textBox_XS"), run.Text("textBox_YA"), run.Text("textBox_XO")})
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OneShotShowsTheCropScaledWithCountOne()
+        FormRun.Run(
+            Sub(run)
+                run.Click("button_one")
+                Dim picture = run.Find(Of PictureBox)("pictureBox1")
+                Assert.True(run.WaitFor(Function() picture.Image IsNot Nothing))
+                Assert.Equal(New Drawing.Size(384, 288), picture.Size)
+                Assert.Equal("1", run.Text("textBox_C"))
+                Assert.NotEqual("", run.Text("textBox_rate"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AutoTakesOneShotAfterAnother()
+        FormRun.Run(
+            Sub(run)
+                Dim picture = run.Find(Of PictureBox)("pictureBox1")
+                Dim frames As New HashSet(Of Drawing.Image)
+                run.Click("button_auto")
+                Assert.True(run.WaitFor(Function()
+                                            If picture.Image IsNot Nothing Then frames.Add(picture.Image)
+                                            Return frames.Count = 3
+                                        End Function))
+                run.Click("button_stop")
+                Assert.Equal("1", run.Text("textBox_C"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ContinuousGrabCountsUntilStop()
+        FormRun.Run(
+            Sub(run)
+                run.Click("button_continue")
+                Assert.True(run.WaitFor(Function() run.Text("textBox_C") <> "" AndAlso CInt(run.Text("textBox_C")) >= 5))
+                run.Click("button_stop")
+                Dim count = run.Text("textBox_C")
+                Assert.False(run.WaitFor(Function() run.Text("textBox_C") <> count, 0.5))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WrongSizeStopsTheCaptureAndSaysSo()
+        FormRun.Run(
+            Sub(run)
+                run.Find(Of TextBox)("textBox_XS").Text = "0"
+                run.Click("button_continue")
+                Assert.True(run.WaitFor(Function() run.Messages.Contains(Wrong_Size)))
+                Assert.False(run.WaitFor(Function() run.Messages.Count > 2, 0.5))
+                Assert.Null(run.Find(Of PictureBox)("pictureBox1").Image)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CloseStopsTheCapture()
+        FormRun.Run(
+            Sub(run)
+                run.Click("button_continue")
+                Assert.True(run.WaitFor(Function() run.Text("textBox_C") <> ""))
+                run.Form.Close()
+                Assert.Equal(0S, Cropping.AngeloRTV.AngeloRTV_Capture_Start(0, 1))
+                Cropping.AngeloRTV.AngeloRTV_Capture_Stop(0)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The channel reaches the card as a bit mask, and each format has its own source size: an
+    ''' X_Offset + X_Active of 760 is beyond NTSC's 640 but inside PAL's 768.
+    ''' </summary>
+    <Fact>
+    Public Sub ChannelMaskAndFormatSourceSize()
+        FormRun.Run(
+            Sub(run)
+                Dim picture = run.Find(Of PictureBox)("pictureBox1")
+                run.Find(Of ComboBox)("comboBox_channel").SelectedIndex = 2
+                run.Find(Of TextBox)("textBox_XA").Text = "600"
+                run.Click("button_one")
+                Assert.True(run.WaitFor(Function() run.Messages.Contains(Wrong_Size)))
+                run.Find(Of ComboBox)("comboBox_format").SelectedIndex = 1
+                run.Click("button_one")
+                Assert.True(run.WaitFor(Function() picture.Image IsNot Nothing))
+                Assert.Equal(New Drawing.Size(480, 288), picture.Size)
+                Dim address As IntPtr, width, height, length As Integer
+                Cropping.AngeloRTV.AngeloRTV_Get_Frame(0, address, width, height, length)
+                ' Blue and green give the source place (160, 120), red 64 times the channel.
+                Assert.Equal({160, 120, 128}, {Runtime.InteropServices.Marshal.ReadByte(address), Runtime.InteropServices.Marshal.ReadByte(address, 1), Runtime.InteropServices.Marshal.ReadByte(address, 2)})
             End Sub)
     End Sub
 End Class

@@ -1,17 +1,39 @@
 ''' <summary>
-''' Runs Form1 as the program does: on a thread of its own with the Windows Forms message loop,
+''' Runs Form1 as the program does: on a Windows Forms thread that pumps its messages,
 ''' shown through its own Load handler. Every message box it raises is recorded and closed.
 ''' </summary>
 Friend Class FormRun
     Public ReadOnly Form As New Cropping.Form1()
     Public ReadOnly Messages As New List(Of String)
 
-    Public Shared Sub Run(job As Action(Of FormRun))
-        Dim failure As Exception = Nothing
-        Dim ui As New Thread(Sub() failure = RunHere(job))
+    ' One thread runs every job, as one program would: Mono's Windows Forms posts to the thread
+    ' that first made its synchronization context.
+    Private Shared ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
+    Private Shared ReadOnly Ui As Thread = Start_Ui()
+
+    Private Shared Function Start_Ui() As Thread
+        Dim ui As New Thread(AddressOf Work) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        ui.Join()
+        Return ui
+    End Function
+
+    Private Shared Sub Work()
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        For Each job In Jobs.GetConsumingEnumerable()
+            job()
+        Next
+    End Sub
+
+    Public Shared Sub Run(job As Action(Of FormRun))
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim()
+            Jobs.Add(Sub()
+                         failure = RunHere(job)
+                         done.Set()
+                     End Sub)
+            done.Wait()
+        End Using
         If failure IsNot Nothing Then
             Throw New Exception(failure.ToString(), failure)
         End If
@@ -19,7 +41,6 @@ Friend Class FormRun
 
     Private Shared Function RunHere(job As Action(Of FormRun)) As Exception
         Try
-            SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
             Dim run As New FormRun()
             Dim dismiss As New Windows.Forms.Timer() With {.Interval = 50, .Enabled = True}
             AddHandler dismiss.Tick, Sub() run.CloseMessageBoxes()
@@ -46,13 +67,17 @@ Friend Class FormRun
         Return CType(Form.Controls.Find(name, True)(0), T)
     End Function
 
+    Public Sub Click(name As String)
+        Find(Of Button)(name).PerformClick()
+    End Sub
+
     Public Function Text(name As String) As String
         Return Find(Of Control)(name).Text
     End Function
 
     ''' <summary>Pumps the message loop until the condition holds, for 5 seconds at most.</summary>
-    Public Function WaitFor(condition As Func(Of Boolean)) As Boolean
-        Dim deadline = DateTime.Now.AddSeconds(5)
+    Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 5) As Boolean
+        Dim deadline = DateTime.Now.AddSeconds(seconds)
         Do Until condition()
             If DateTime.Now > deadline Then Return False
             Application.DoEvents()
