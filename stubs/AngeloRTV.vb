@@ -133,7 +133,27 @@ Public Class AngeloRTV
         Ports(PortNo).GPIO = Status
     End Sub
 
+    ' Writes the port's last frame: File_Format 0 is TIF, 1 BMP, 2 JPG at the Quality given.
+    ' Answers -1, and writes nothing, while the port has no frame.
     Public Shared Function AngeloRTV_Save_File(PortNo As Short, File_Name As String, File_Format As Integer, Quality As Integer) As Integer
+        Dim p = Ports(PortNo)
+        If p.Width <= 0 Or p.Height <= 0 Then
+            Return -1
+        End If
+        ' Copied row by row into a bitmap of libgdiplus's own, which lays out 24-bit pixels its way.
+        Using frame As New Drawing.Bitmap(p.Width, p.Height, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            Dim data = frame.LockBits(New Drawing.Rectangle(0, 0, p.Width, p.Height), Drawing.Imaging.ImageLockMode.WriteOnly, frame.PixelFormat)
+            Dim row(p.Width * p.Bytes_Pixel - 1) As Byte
+            For y = 0 To p.Height - 1
+                Runtime.InteropServices.Marshal.Copy(p.Buffer + y * row.Length, row, 0, row.Length)
+                Runtime.InteropServices.Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, row.Length)
+            Next
+            frame.UnlockBits(data)
+            Dim format = {Drawing.Imaging.ImageFormat.Tiff, Drawing.Imaging.ImageFormat.Bmp, Drawing.Imaging.ImageFormat.Jpeg}(File_Format)
+            Dim parameters As New Drawing.Imaging.EncoderParameters(1)
+            parameters.Param(0) = New Drawing.Imaging.EncoderParameter(Drawing.Imaging.Encoder.Quality, CLng(Quality))
+            frame.Save(File_Name, Drawing.Imaging.ImageCodecInfo.GetImageEncoders().First(Function(codec) codec.FormatID = format.Guid), If(File_Format = 2, parameters, Nothing))
+        End Using
         Return 0
     End Function
 

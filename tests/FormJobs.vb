@@ -114,4 +114,35 @@ Public Class FormJobs
                 Assert.Equal({160, 120, 128}, {Runtime.InteropServices.Marshal.ReadByte(address), Runtime.InteropServices.Marshal.ReadByte(address, 1), Runtime.InteropServices.Marshal.ReadByte(address, 2)})
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheFrameAsTifBmpAndJpg()
+        FormRun.Run(
+            Sub(run)
+                Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+                ' Port 3 has had no frame: nothing is written.
+                run.Find(Of ComboBox)("comboBox_port").SelectedIndex = 3
+                run.Find(Of ComboBox)("comboBox_channel").SelectedIndex = 1
+                run.Click("button_set")
+                run.Save(IO.Path.Combine(folder, "None.tif"), 1)
+                Assert.Empty(IO.Directory.GetFiles(folder))
+                run.Click("button_one")
+                Assert.True(run.WaitFor(Function() run.Text("textBox_C") = "1"))
+                Dim formats = {Drawing.Imaging.ImageFormat.Tiff, Drawing.Imaging.ImageFormat.Bmp, Drawing.Imaging.ImageFormat.Jpeg}
+                For filter_Index = 1 To 3
+                    Dim file = IO.Path.Combine(folder, "Image." & {"tif", "bmp", "jpg"}(filter_Index - 1))
+                    run.Save(file, filter_Index)
+                    Using saved As New Drawing.Bitmap(file)
+                        Assert.Equal(formats(filter_Index - 1).Guid, saved.RawFormat.Guid)
+                        Assert.Equal(New Drawing.Size(384, 288), saved.Size)
+                        ' The crop's origin (160, 120) on channel 1; JPEG at quality 50 comes near.
+                        Dim origin = saved.GetPixel(0, 0)
+                        Dim tolerance = If(filter_Index = 3, 12, 0)
+                        Assert.InRange(origin.B, 160 - tolerance, 160 + tolerance)
+                        Assert.InRange(origin.G, 120 - tolerance, 120 + tolerance)
+                        Assert.InRange(origin.R, 64 - tolerance, 64 + tolerance)
+                    End Using
+                Next
+            End Sub)
+    End Sub
 End Class

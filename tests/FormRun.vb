@@ -5,6 +5,8 @@
 Friend Class FormRun
     Public ReadOnly Form As New Cropping.Form1()
     Public ReadOnly Messages As New List(Of String)
+    ' What to do with the next save dialog that opens.
+    Private Answer_Dialog As Action(Of FileDialog)
 
     ' One thread runs every job, as one program would: Mono's Windows Forms posts to the thread
     ' that first made its synchronization context.
@@ -57,10 +59,27 @@ Friend Class FormRun
     Private Sub CloseMessageBoxes()
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If open.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open)))
+                Messages.Add(CStr(open.GetType().GetField("msgbox_text", Private_Member).GetValue(open)))
                 open.Close()
+            ElseIf open.GetType().Name = "DialogForm" AndAlso Answer_Dialog IsNot Nothing Then
+                Dim answer = Answer_Dialog
+                Answer_Dialog = Nothing
+                answer(CType(GetType(Cropping.Form1).GetProperty("saveFileDialog1", Private_Member).GetValue(Form), FileDialog))
             End If
         Next
+    End Sub
+
+    Private Const Private_Member = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ''' <summary>Clicks Save and answers its dialog with this file and file type, as a user would.</summary>
+    Public Sub Save(file As String, filter_Index As Integer)
+        Answer_Dialog = Sub(dialog)
+                            Dim field = Function(name As String) dialog.GetType().BaseType.GetField(name, Private_Member).GetValue(dialog)
+                            CType(field("fileTypeComboBox"), ComboBox).SelectedIndex = filter_Index - 1
+                            CType(field("fileNameComboBox"), ComboBox).Text = file
+                            CType(field("openSaveButton"), Button).PerformClick()
+                        End Sub
+        Click("button_save")
     End Sub
 
     Public Function Find(Of T As Control)(name As String) As T
