@@ -45,7 +45,7 @@ Friend Class FormRun
         Try
             Dim run As New FormRun()
             Dim dismiss As New Windows.Forms.Timer() With {.Interval = 50, .Enabled = True}
-            AddHandler dismiss.Tick, Sub() run.CloseMessageBoxes()
+            AddHandler dismiss.Tick, Sub() run.Answer_Dialogs()
             run.Form.Show()
             job(run)
             run.Form.Close()
@@ -56,7 +56,7 @@ Friend Class FormRun
         End Try
     End Function
 
-    Private Sub CloseMessageBoxes()
+    Private Sub Answer_Dialogs()
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If open.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(open.GetType().GetField("msgbox_text", Private_Member).GetValue(open)))
