@@ -11,14 +11,12 @@ Friend Class FormRun
     ' One thread runs every job, as one program would: Mono's Windows Forms posts to the thread
     ' that first made its synchronization context.
     Private Shared ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
-    Private Shared ReadOnly Ui As Thread = Start_Ui()
 
-    Private Shared Function Start_Ui() As Thread
+    Shared Sub New()
         Dim ui As New Thread(AddressOf Work) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        Return ui
-    End Function
+    End Sub
 
     Private Shared Sub Work()
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
