@@ -113,12 +113,16 @@ Partial Public Class Form1
         AngeloRTV.AngeloRTV_Set_GPIO_Sts(PortNo, 1)
         QueryPerformanceCounter(Cur)
         ' The Bitmap wraps the driver buffer in place, so the buffer must stay valid while the
-        ' image is shown. With 3 bytes per pixel, a width of 640 gives a stride of 1920.
-        bmp = New Bitmap(m_width, m_height, m_width * CInt(Byte_Pixel), Imaging.PixelFormat.Format24bppRgb, BufferAddress)
+        ' image is shown. Its rows are padded to a multiple of 4 bytes, as GDI+ requires: with 3
+        ' bytes per pixel, a width of 640 gives a stride of 1920 and a width of 10 one of 32.
+        Dim shown As Bitmap = bmp
+        bmp = New Bitmap(m_width, m_height, ((m_width * CInt(Byte_Pixel) + 3) \ 4) * 4, Imaging.PixelFormat.Format24bppRgb, BufferAddress)
         ' SendMessage waits until DefWndProc has handled the message. So Pre is updated only
-        ' after the rate and interval for this frame have been shown.
+        ' after the rate and interval for this frame have been shown, and the frame shown
+        ' before is no longer in the picture box when it is disposed.
         SendMessage(m_handle, &H400, IntPtr.Zero, IntPtr.Zero)
         Pre = Cur
+        If shown IsNot Nothing Then shown.Dispose()
     End Sub
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -252,9 +256,8 @@ Partial Public Class Form1
         saveFileDialog1.Filter = "Color TIF Files (*.tif)|*.tif|Color BMP Files (*.bmp)|*.bmp|Jpeg Files (*.jpg)|*.jpg"
         saveFileDialog1.Title = "Save an Image File"
         saveFileDialog1.FileName = "Image"
-        saveFileDialog1.ShowDialog()
 
-        If saveFileDialog1.FileName <> "" Then
+        If saveFileDialog1.ShowDialog() = DialogResult.OK AndAlso saveFileDialog1.FileName <> "" Then
             ' FilterIndex is 1-based. It maps to format codes 0, 1 and 2 in filter order. The
             ' file is saved from the driver's port, not from the picture box.
             Select Case saveFileDialog1.FilterIndex

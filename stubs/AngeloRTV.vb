@@ -24,6 +24,10 @@ Public Class AngeloRTV
         ' wraps it while a frame is shown.
         Public ReadOnly Buffer As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(768 * 576 * 4)
         Public Width, Height As Integer
+        ' Bytes from one row of the frame to the next: rows are padded to 4 bytes, as GDI+ wants.
+        Public Function Stride() As Integer
+            Return ((Width * Bytes_Pixel + 3) \ 4) * 4
+        End Function
         Public Writing As Boolean
         Public Grabber As Threading.Timer
         ' Raised by every stop, so that frames of a stopped capture are dropped.
@@ -126,7 +130,7 @@ Public Class AngeloRTV
         Address = p.Buffer
         Width = p.Width
         Height = p.Height
-        Length = p.Width * p.Height * p.Bytes_Pixel
+        Length = p.Stride() * p.Height
     End Sub
 
     Public Shared Sub AngeloRTV_Set_GPIO_Sts(PortNo As Short, Status As Integer)
@@ -145,7 +149,7 @@ Public Class AngeloRTV
             Dim data = frame.LockBits(New Drawing.Rectangle(0, 0, p.Width, p.Height), Drawing.Imaging.ImageLockMode.WriteOnly, frame.PixelFormat)
             Dim row(p.Width * p.Bytes_Pixel - 1) As Byte
             For y = 0 To p.Height - 1
-                Runtime.InteropServices.Marshal.Copy(p.Buffer + y * row.Length, row, 0, row.Length)
+                Runtime.InteropServices.Marshal.Copy(p.Buffer + y * p.Stride(), row, 0, row.Length)
                 Runtime.InteropServices.Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, row.Length)
             Next
             frame.UnlockBits(data)
@@ -201,7 +205,7 @@ Public Class AngeloRTV
                 row(x * p.Bytes_Pixel + 1) = CByte(source_Y Mod 256)
                 row(x * p.Bytes_Pixel + 2) = CByte(64 * channel + 8 * (source_X \ 256) + source_Y \ 256)
             Next
-            Runtime.InteropServices.Marshal.Copy(row, 0, p.Buffer + y * row.Length, row.Length)
+            Runtime.InteropServices.Marshal.Copy(row, 0, p.Buffer + y * p.Stride(), row.Length)
         Next
     End Sub
 End Class

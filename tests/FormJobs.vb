@@ -36,6 +36,11 @@ Public Class FormJobs
                 Assert.Equal(New Drawing.Size(384, 288), picture.Size)
                 Assert.Equal("1", run.Text("textBox_C"))
                 Assert.NotEqual("", run.Text("textBox_rate"))
+                ' 10 pixels of 3 bytes: a row of 30 bytes is padded to 32.
+                run.Find(Of TextBox)("textBox_XA").Text = "10"
+                run.Find(Of TextBox)("textBox_XS").Text = "1"
+                run.Click("button_one")
+                Assert.True(run.WaitFor(Function() picture.Width = 10))
             End Sub)
     End Sub
 
@@ -143,6 +148,10 @@ Public Class FormJobs
                         Assert.InRange(origin.R, 64 - tolerance, 64 + tolerance)
                     End Using
                 Next
+                ' Cancel writes nothing, not even the "Image" that the dialog starts with.
+                IO.Directory.SetCurrentDirectory(folder)
+                run.Save(IO.Path.Combine(folder, "Cancelled.tif"), 1, "cancelButton")
+                Assert.Equal(3, IO.Directory.GetFiles(folder).Length)
             End Sub)
     End Sub
 End Class

@@ -69,13 +69,13 @@ Friend Class FormRun
 
     Private Const Private_Member = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
-    ''' <summary>Clicks Save and answers its dialog with this file and file type, as a user would.</summary>
-    Public Sub Save(file As String, filter_Index As Integer)
+    ''' <summary>Clicks Save and answers its dialog with this file and file type and the button given, as a user would.</summary>
+    Public Sub Save(file As String, filter_Index As Integer, Optional button As String = "openSaveButton")
         Answer_Dialog = Sub(dialog)
                             Dim field = Function(name As String) dialog.GetType().BaseType.GetField(name, Private_Member).GetValue(dialog)
                             CType(field("fileTypeComboBox"), ComboBox).SelectedIndex = filter_Index - 1
                             CType(field("fileNameComboBox"), ComboBox).Text = file
-                            CType(field("openSaveButton"), Button).PerformClick()
+                            CType(field(button), Button).PerformClick()
                         End Sub
         Click("button_save")
     End Sub
