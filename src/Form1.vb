@@ -40,8 +40,7 @@ Partial Public Class Form1
     Private Pre As Double
 
     ''' <summary>
-    ''' These are WM_USER and WM_USER+1. CallBackProc sends them as the literals &amp;H400 and
-    ''' &amp;H401, so both places must change together.
+    ''' These are WM_USER and WM_USER+1.
     ''' </summary>
     Private Const WM_Bmp As Integer = &H400
     Private Const WM_StopCapture As Integer = &H401
@@ -106,7 +105,7 @@ Partial Public Class Form1
         ' Capture is stopped through the window message before the box is shown, so no more
         ' frames arrive with this size.
         If m_width <= 0 Or m_height <= 0 Then
-            SendMessage(m_handle, &H401, IntPtr.Zero, IntPtr.Zero)
+            SendMessage(m_handle, WM_StopCapture, IntPtr.Zero, IntPtr.Zero)
             MessageBox.Show("Wrong size by user's setting")
             Return
         End If
@@ -120,7 +119,7 @@ Partial Public Class Form1
         ' SendMessage waits until DefWndProc has handled the message. So Pre is updated only
         ' after the rate and interval for this frame have been shown, and the frame shown
         ' before is no longer in the picture box when it is disposed.
-        SendMessage(m_handle, &H400, IntPtr.Zero, IntPtr.Zero)
+        SendMessage(m_handle, WM_Bmp, IntPtr.Zero, IntPtr.Zero)
         Pre = Cur
         If shown IsNot Nothing Then shown.Dispose()
     End Sub
