@@ -87,19 +87,18 @@ Partial Public Class Form1
 
     Public Sub CallBackProc(BufferAddress As IntPtr, PortNo As Short)
         Dim address = IntPtr.Zero
-        Dim l As Integer
-        l = 0
-        Dim c2 As Integer = 0
+        Dim l As Integer = 0
+        Dim Int_Status As Integer = 0
 
         ' Counted before the busy check, so the count includes interrupts whose frame was
         ' skipped.
         Int_Count += 1
 
-        AngeloRTV.AngeloRTV_Get_Int_Status(PortNo, c2)
+        AngeloRTV.AngeloRTV_Get_Int_Status(PortNo, Int_Status)
         AngeloRTV.AngeloRTV_Get_Frame(PortNo, address, m_width, m_height, l)
 
         ' status == 1 meaning image is under processing
-        If (c2 And 1) = 1 Then
+        If (Int_Status And 1) = 1 Then
             Return
         End If
         ' Capture is stopped through the window message before the box is shown, so no more
