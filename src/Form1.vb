@@ -114,7 +114,7 @@ Partial Public Class Form1
         ' image is shown. Its rows are padded to a multiple of 4 bytes, as GDI+ requires: with 3
         ' bytes per pixel, a width of 640 gives a stride of 1920 and a width of 10 one of 32.
         Dim shown As Bitmap = bmp
-        bmp = New Bitmap(m_width, m_height, ((m_width * CInt(Byte_Pixel) + 3) \ 4) * 4, Imaging.PixelFormat.Format24bppRgb, BufferAddress)
+        bmp = New Bitmap(m_width, m_height, ((m_width * Byte_Pixel + 3) \ 4) * 4, Imaging.PixelFormat.Format24bppRgb, BufferAddress)
         ' SendMessage waits until DefWndProc has handled the message. So Pre is updated only
         ' after the rate and interval for this frame have been shown, and the frame shown
         ' before is no longer in the picture box when it is disposed.
@@ -156,9 +156,9 @@ Partial Public Class Form1
         PortNo = Short.Parse(comboBox_port.SelectedItem.ToString())
         Channel = Short.Parse(comboBox_channel.SelectedItem.ToString())
         ' Combo index 0 is NTSC and 1 is PAL.
-        Video_Format = CByte(comboBox_format.SelectedIndex.ToString())
+        Video_Format = CByte(comboBox_format.SelectedIndex)
         ' Channel number as a bit mask: channel 2 gives 4.
-        Dim Channel1 As Short = Short.Parse(CStr(Math.Pow(2, Channel)))
+        Dim Channel_Mask As Short = CShort(Math.Pow(2, Channel))
 
         ' Empty fields get defaults that are written back to the box. Non-numeric text throws
         ' in the parse below.
@@ -206,7 +206,7 @@ Partial Public Class Form1
         ' The labels ask for offset + active <= 640 in X and <= 480 in Y. The demo values 160
         ' + 480 and 120 + 360 sit exactly on those limits.
         AngeloRTV.AngeloRTV_Set_Image_Geometric(PortNo, XOffset, YOffset, XActive, YActive, XScale_Factor, YScale_Factor)
-        AngeloRTV.AngeloRTV_Select_Channel(PortNo, Channel1)
+        AngeloRTV.AngeloRTV_Select_Channel(PortNo, Channel_Mask)
     End Sub
 
     Private Sub button_one_Click(sender As Object, e As EventArgs) Handles button_one.Click
