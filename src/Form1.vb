@@ -12,7 +12,7 @@ Partial Public Class Form1
     Private Const Max_Port As Integer = 16
 
     ' Mandatory: class variable
-    Private bmp As Bitmap     ' for catching the grem from AngeloRTV.dll.
+    Private bmp As Bitmap     ' for catching the frame from AngeloRTV.dll.
     ''' <summary>
     ''' Kept in a field so the delegate stays reachable while the driver holds it. If it were a
     ''' local, the garbage collector could collect it while callbacks are still coming in.
