@@ -261,15 +261,10 @@ Partial Public Class Form1
             Select Case saveFileDialog1.FilterIndex
                 Case 1
                     AngeloRTV.AngeloRTV_Save_File(PortNo, saveFileDialog1.FileName, 0, 0)
-                    Exit Select
                 Case 2
                     AngeloRTV.AngeloRTV_Save_File(PortNo, saveFileDialog1.FileName, 1, 0)
-                    Exit Select
                 Case 3
                     AngeloRTV.AngeloRTV_Save_File(PortNo, saveFileDialog1.FileName, 2, 50)
-                    Exit Select
-                Case Else
-                    Exit Select
             End Select
         End If
     End Sub
